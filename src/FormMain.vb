@@ -142,7 +142,7 @@ Friend Class FormMain
         CheckSaveIDPass.CheckState = CShort(GetSetting(APP_VENDOR, AMEBLO_TBSE, "SaveIDPass", "0"))
         If CheckSaveIDPass.CheckState = System.Windows.Forms.CheckState.Checked Then
             TextAmebloID.Text = GetSetting(APP_VENDOR, AMEBLO_TBSE, "AmebloID", "")
-            TextPassword.Text = GetSetting(APP_VENDOR, AMEBLO_TBSE, "Password", "")
+            TextPassword.Text = DecryptPassword(GetSetting(APP_VENDOR, AMEBLO_TBSE, "Password", ""))
         End If
         CheckAuto.CheckState = CShort(GetSetting(APP_VENDOR, AMEBLO_TBSE, "CheckAuto", "0"))
         TextInterval.Text = GetSetting(APP_VENDOR, AMEBLO_TBSE, "Interval", "60")
@@ -174,7 +174,7 @@ Friend Class FormMain
         SaveSetting(APP_VENDOR, AMEBLO_TBSE, "SaveIDPass", CheckSaveIDPass.CheckState)
         If CheckSaveIDPass.CheckState = System.Windows.Forms.CheckState.Checked Then
             SaveSetting(APP_VENDOR, AMEBLO_TBSE, "AmebloID", TextAmebloID.Text)
-            SaveSetting(APP_VENDOR, AMEBLO_TBSE, "Password", TextPassword.Text)
+            SaveSetting(APP_VENDOR, AMEBLO_TBSE, "Password", EncryptPassword(TextPassword.Text))
         Else
             SaveSetting(APP_VENDOR, AMEBLO_TBSE, "AmebloID", "")
             SaveSetting(APP_VENDOR, AMEBLO_TBSE, "Password", "")
