@@ -1,9 +1,6 @@
 Public Class SettingsTest
     Implements IDisposable
 
-    Private Const APP As String = "SampleAuthor"
-    Private Const SECTION As String = "AmebloTBSpamEraser"
-
     Private Shared Function OpenForm() As FormMain
         Dim form As New FormMain
         form.Show()
@@ -19,7 +16,7 @@ Public Class SettingsTest
         form.TextBlogTitle.Text = "spam*" & vbCrLf
         form.CheckSpamDetection.Checked = True
         form.Close()
-        Dim stored As String = GetSetting(APP, SECTION, "Password", "")
+        Dim stored As String = GetSetting(BlogSession.APP, BlogSession.SECTION, "Password", "")
         Assert.NotEqual("", stored)
         Assert.DoesNotContain("Secret-Pass123", stored)
 
@@ -39,6 +36,6 @@ Public Class SettingsTest
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        DeleteSetting(APP, SECTION)
+        DeleteSetting(BlogSession.APP, BlogSession.SECTION)
     End Sub
 End Class
