@@ -129,7 +129,7 @@ Public Class AmebaServer
     ''' </summary>
     Private Sub List(ByVal response As HttpListenerResponse, ByVal kind As String, ByVal records As List(Of String()), ByVal fields() As String)
         Dim html As New Text.StringBuilder
-        html.Append("<FORM name=" & kind & "ListForm method=post action=""/ucs/" & kind & "/" & kind & "confirm.do"">")
+        html.Append(ListForm(kind))
         html.Append("<INPUT type=hidden name=proc value="""">")
         For Each record As String() In records
             html.Append("<DIV>" & Hidden("entry_id", record(0)))
@@ -149,7 +149,7 @@ Public Class AmebaServer
     Private Sub Confirm(ByVal response As HttpListenerResponse, ByVal form As Specialized.NameValueCollection, ByVal kind As String, ByVal records As List(Of String()))
         Dim chosen() As String = If(form.GetValues("del_index"), New String() {})
         If form("proc") <> "spam_delete" Then
-            Dim html As String = "<FORM name=" & kind & "ListForm method=post action=""/ucs/" & kind & "/" & kind & "confirm.do"">" & Hidden("proc", "spam_delete")
+            Dim html As String = ListForm(kind) & Hidden("proc", "spam_delete")
             For Each id As String In chosen
                 html &= Hidden("del_index", id) & "<P>" & Escape(id) & "</P>"
             Next
@@ -167,6 +167,11 @@ Public Class AmebaServer
         Using reader As New IO.StreamReader(request.InputStream, Text.Encoding.UTF8)
             Return Web.HttpUtility.ParseQueryString(reader.ReadToEnd(), Text.Encoding.UTF8)
         End Using
+    End Function
+
+    ''' <summary>The list's and the confirm page's form: both post to the confirm step.</summary>
+    Private Shared Function ListForm(ByVal kind As String) As String
+        Return "<FORM name=" & kind & "ListForm method=post action=""/ucs/" & kind & "/" & kind & "confirm.do"">"
     End Function
 
     Private Shared Function Hidden(ByVal name As String, ByVal value As String) As String
