@@ -499,8 +499,8 @@ Friend Class FormMain
                             End If
                             mstrCommentList = strComment & vbCrLf & mstrCommentList
                             If bFound Then
-                                ' No blog name is passed for comments. An empty URL makes
-                                ' AddIfNotExist learn nothing.
+                                ' No blog name is passed for comments, so only the URL is
+                                ' learned. An empty URL makes AddIfNotExist learn nothing.
                                 AddIfNotExist("", strURL)
                                 objElement.Checked = True
                                 i = True
@@ -653,8 +653,8 @@ L0:
         bFound = False
         CheckNGWord(mcolBlogTitle, strBlogName, bFound)
         ' Skipped when an existing pattern already matches the name, so covered names are not
-        ' added again.
-        If Not bFound Then
+        ' added again, and for an empty name, which would match every nameless sender.
+        If Not bFound And strBlogName <> "" Then
             strValue = TextBlogTitle.Text
             ' Adds a line break first when the box does not already end with one, so the new entry
             ' starts on its own line.

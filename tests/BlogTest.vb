@@ -63,6 +63,7 @@ Public Class BlogTest
                 "trackback|8|selfname|selfname|http://s.example/q" & vbLf &
                 "comment|11|friend|hi|http://ameblo.jp/friend/|nice photo" & vbLf &
                 "comment|12|x|y|http://c.example/z|buy pills now" & vbLf &
+                "comment|16||thanks|http://e.example/|good post" & vbLf &
                 "comment|13|bot|again|http://d.example/c/1|same text" & vbLf &
                 "comment|14|bot|again|http://d.example/c/1|same text" & vbLf &
                 "comment|15|bot|again|http://d.example/c/1|same text" & vbLf,
@@ -71,7 +72,7 @@ Public Class BlogTest
             Assert.False(blog.Form.CommandDelete.Enabled)
             blog.WaitForLog("削除処理が完了しました。")
             Assert.Equal("1,3", blog.Ids(blog.Server.Trackbacks))
-            Assert.Equal("11", blog.Ids(blog.Server.Comments))
+            Assert.Equal("11,16", blog.Ids(blog.Server.Comments))
             Assert.Contains(vbCrLf & "repeat" & vbCrLf, blog.Form.TextBlogTitle.Text)
             Assert.Contains(vbCrLf & "selfname" & vbCrLf, blog.Form.TextBlogTitle.Text)
             Assert.Contains("http://r.example/p/*" & vbCrLf, blog.Form.TextBlogURL.Text)
