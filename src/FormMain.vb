@@ -194,53 +194,41 @@ Friend Class FormMain
     End Sub
 
     Private Sub TextArticleTitle_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles TextArticleTitle.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         ' Matching reads the collections, not the boxes, so each list is rebuilt when its box is
         ' validated. Code that edits a box must rebuild or add to its collection itself.
         mcolArticleTitle = TextToCol(TextArticleTitle.Text)
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub TextBlogTitle_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles TextBlogTitle.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         mcolBlogTitle = TextToCol(TextBlogTitle.Text)
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub TextBlogURL_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles TextBlogURL.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         mcolBlogURL = TextToCol(TextBlogURL.Text)
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub TextCommentText_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles TextCommentText.Validating, TextArticleTitle.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         mcolCommentText = TextToCol(TextCommentText.Text)
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub TextInterval_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles TextInterval.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         On Error Resume Next
         ' If the text does not convert, Resume Next skips the assignment, i stays 0 and the
         ' message is shown. Setting Cancel keeps focus in the box.
         Dim i As Integer = CInt(TextInterval.Text)
         If i < 15 Then
             MsgBox("監視間隔は 15 分以上にしてください。", MsgBoxStyle.Critical, "Ameblo Trackback SPAM Eraser")
-            Cancel = True
+            eventArgs.Cancel = True
         End If
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub TextAutoDownload_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles TextAutoDownload.Validating
-        Dim Cancel As Boolean = eventArgs.Cancel
         On Error Resume Next
         Dim i As Integer = CInt(TextAutoDownload.Text)
         If i < 15 Then
             MsgBox("ダウンロード間隔は 15 分以上にしてください。", MsgBoxStyle.Critical, "Ameblo Trackback SPAM Eraser")
-            Cancel = True
+            eventArgs.Cancel = True
         End If
-        eventArgs.Cancel = Cancel
     End Sub
 
     Private Sub WebBrowser1_Navigating(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
