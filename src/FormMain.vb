@@ -232,10 +232,8 @@ Friend Class FormMain
     End Sub
 
     Private Sub WebBrowser1_Navigating(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles WebBrowser1.Navigating
-        Dim url, target, cancel As String
+        Dim url As String
         url = eventArgs.Url.ToString
-        target = eventArgs.TargetFrameName
-        cancel = eventArgs.Cancel
         ' A pattern without wildcards is a plain comparison, so only this exact empty-host URL is
         ' cancelled.
         If url Like "http:///" Then
@@ -741,10 +739,6 @@ L0:
         Next
         DecryptPassword = RtnVal
     End Function
-
-    Private Sub WebBrowser1_Navigated(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.WebBrowserNavigatedEventArgs) Handles WebBrowser1.Navigated
-        Dim url As String = eventArgs.Url.ToString()
-    End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Try

@@ -13,7 +13,6 @@ Namespace Global.System.Windows.Forms
         Private mDocument As WebBrowserDocument
 
         Public Event Navigating As WebBrowserNavigatingEventHandler
-        Public Event Navigated As WebBrowserNavigatedEventHandler
         Public Event DocumentCompleted As WebBrowserDocumentCompletedEventHandler
 
         Shared Sub New()
@@ -72,7 +71,6 @@ Namespace Global.System.Windows.Forms
                 ' No answer at all: an empty page at the URL asked for.
             End Try
             mDocument = New WebBrowserDocument(Me, url, html)
-            RaiseEvent Navigated(Me, New WebBrowserNavigatedEventArgs(url))
             RaiseEvent DocumentCompleted(Me, New WebBrowserDocumentCompletedEventArgs(url))
         End Sub
     End Class
