@@ -336,7 +336,7 @@ Friend Class FormMain
     Private Sub CheckTrackback(ByRef objDoc As Object)
         On Error Resume Next
         Dim objElement, objForm As Object
-        Dim i As Boolean
+        Dim bDelete As Boolean
         Dim bFound As Boolean
         Dim strBlogName As String = ""
         Dim strURL, strArticle, strTrack As String
@@ -349,7 +349,7 @@ Friend Class FormMain
             Exit Sub
         End If
         WriteLog("トラックバックリストの取得を完了しました。")
-        i = False
+        bDelete = False
         mstrTrackbackList = ""
         For Each objElement In objForm.elements
             If TypeName(objElement) Like "HTMLInputElement*" Then
@@ -401,14 +401,14 @@ Friend Class FormMain
                                 ' relying on duplicates.
                                 AddIfNotExist(strBlogName, strURL)
                                 objElement.Checked = True
-                                i = True
+                                bDelete = True
                                 WriteLog("削除:" & strTrack)
                             End If
                         End If
                 End Select
             End If
         Next objElement
-        If i Then
+        If bDelete Then
             ' One submit after the loop sends every checked box together.
             objForm.submit()
             If Err.Number = 0 Then
@@ -443,7 +443,7 @@ Friend Class FormMain
     Private Sub CheckComment(ByRef objDoc As Object)
         On Error Resume Next
         Dim objElement, objForm As Object
-        Dim i As Boolean
+        Dim bDelete As Boolean
         Dim bFound As Boolean
         Dim strComment As String
         Dim strURL As String
@@ -455,7 +455,7 @@ Friend Class FormMain
             Exit Sub
         End If
         WriteLog("コメントリストの取得を完了しました。")
-        i = False
+        bDelete = False
         mstrCommentList = ""
         For Each objElement In objForm.elements
             If TypeName(objElement) Like "HTMLInputElement*" Then
@@ -489,14 +489,14 @@ Friend Class FormMain
                                 ' learned. An empty URL makes AddIfNotExist learn nothing.
                                 AddIfNotExist("", strURL)
                                 objElement.Checked = True
-                                i = True
+                                bDelete = True
                                 WriteLog("削除:" & strComment)
                             End If
                         End If
                 End Select
             End If
         Next objElement
-        If i Then
+        If bDelete Then
             objForm.submit()
             If Err.Number = 0 Then
                 WriteLog("削除リクエストを送信しています。")
