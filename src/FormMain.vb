@@ -51,7 +51,7 @@ Friend Class FormMain
         If CheckAuto.CheckState = System.Windows.Forms.CheckState.Checked Then
             TextInterval.Enabled = True
             If TextInterval.Text = "" Then
-                TextInterval.Text = CStr(60)
+                TextInterval.Text = "60"
             End If
         Else
             TextInterval.Enabled = False
@@ -67,7 +67,7 @@ Friend Class FormMain
         If CheckAutoDownload.CheckState = System.Windows.Forms.CheckState.Checked Then
             TextAutoDownload.Enabled = True
             If TextAutoDownload.Text = "" Then
-                TextAutoDownload.Text = CStr(60)
+                TextAutoDownload.Text = "60"
             End If
         Else
             TextAutoDownload.Enabled = False
