@@ -272,7 +272,7 @@ Friend Class FormMain
             ElseIf url Like "http://blog.ameba.jp/ucs/comment/commentlist.do?*" Then
                 WebBrowser1.Navigate(New System.Uri("http://blog.ameba.jp/ucs/comment/commentlist.do"))
                 WriteLog("削除しました。コメントリストを再取得しています。")
-            ElseIf url Like "http://ameblo.jp/ameblotbspameraser/*" Then
+            ElseIf url Like SPAM_DOWNLOAD_URL & "*" Then
                 DownloadSPAMURL(objDoc)
                 ' DownloadSPAMURL traps its own errors and returns normally, so the run always
                 ' returns to idle after this page.
