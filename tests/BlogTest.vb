@@ -17,7 +17,7 @@ Friend Class BlogSession
         IO.File.WriteAllText(dataFile, data.Replace("|", vbTab))
         Server = New AmebaServer.AmebaServer(dataFile)
         IO.File.Delete(dataFile)
-        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", Server.Start(0))
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", Server.Start())
         For i As Integer = 0 To settings.Length - 1 Step 2
             SaveSetting(APP, SECTION, settings(i), settings(i + 1))
         Next

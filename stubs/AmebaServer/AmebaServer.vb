@@ -36,15 +36,13 @@ Public Class AmebaServer
     End Sub
 
     ''' <summary>
-    ''' Listens on the port, or on a free one when it is 0, and returns the port.
+    ''' Listens on a free port and returns it.
     ''' </summary>
-    Public Function Start(ByVal port As Integer) As Integer
-        If port = 0 Then
-            Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
-            probe.Start()
-            port = CType(probe.LocalEndpoint, IPEndPoint).Port
-            probe.Stop()
-        End If
+    Public Function Start() As Integer
+        Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
         ' Mono takes proxy-form requests for other hosts only with a wildcard prefix.
         mListener.Prefixes.Add("http://*:" & port & "/")
         mListener.Start()
@@ -197,11 +195,11 @@ End Class
 
 Module Program
     ''' <summary>
-    ''' AmebaServer DATAFILE [PORT]: serves until stopped, after printing the proxy setting.
+    ''' AmebaServer DATAFILE: serves until stopped, after printing the proxy setting.
     ''' </summary>
     Sub Main(ByVal args() As String)
         Dim server As New AmebaServer(args(0))
-        Dim port As Integer = server.Start(If(args.Length > 1, CInt(args(1)), 0))
+        Dim port As Integer = server.Start()
         Console.WriteLine("http_proxy=http://127.0.0.1:" & port)
         Threading.Thread.Sleep(Threading.Timeout.Infinite)
     End Sub
